@@ -221,12 +221,14 @@ Partial Public Class AddInsPreRequest
             lblPatientId.Visible = True
             txt_AssessId.Visible = False
             lblAssNo.Visible = False
+            btnAssSearch.Visible = False
             RunScript("$('#PolicyDiv').animate({      opacity: 1  }, 1000, function() {  });")
         Else
             txt_patientId.Visible = False
             lblPatientId.Visible = False
             txt_AssessId.Visible = True
             lblAssNo.Visible = True
+            btnAssSearch.Visible = True
             RunScript("$('#PolicyDiv').animate({      opacity: 0  }, 1000, function() {  });")
         End If
         txt_patientId.Value = ""
@@ -299,7 +301,7 @@ Partial Public Class AddInsPreRequest
 
                         If rblSeach.SelectedIndex = 0 Then
                             instable = obj.LoadInsuranceDetails(obj.PatientNumberConvert(patientNo), "", "")
-                            If instable.Rows.Count = 0 Then
+                            If instable.Rows.Count > 0 Then
                                 Dim dataView As DataView = New DataView(instable)
                                 dataView.Sort = "INS_SLNO desc"
                                 Dim distinctValues As DataTable = dataView.ToTable()

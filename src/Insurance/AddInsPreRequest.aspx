@@ -1,4 +1,4 @@
-<%@ Page Language="vb" AutoEventWireup="false" Inherits="AddInsPreRequest" CodeFile="AddInsPreRequest.aspx.vb" %>
+<%@ Page Language="vb" AutoEventWireup="false" Inherits="AddInsPreRequest" CodeBehind="AddInsPreRequest.aspx.vb" %>
 
 <!DOCTYPE html>
 <html>

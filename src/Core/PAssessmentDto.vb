@@ -1,0 +1,6 @@
+Namespace Cylaza.Mediware.CAS.Core
+
+    Public Class PAssessmentDto
+    End Class
+
+End Namespace
