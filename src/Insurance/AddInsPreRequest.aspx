@@ -67,6 +67,7 @@
                 </ContentTemplate>
             </asp:UpdatePanel>
             </div>
+            <div id="PolicyDiv"><div id="divSelectPolicy" tabindex="3" title="Select policy">Select Policy</div></div>
 
             <div id="divContent" class="LGBorder SummaryInfo ContentDiv ">
                 <asp:UpdatePanel runat="server">
@@ -185,7 +186,7 @@
         <div class="ToolDiv LGBorder LGShadow FooterTools" style="text-align:right;">
             <asp:UpdatePanel runat="server">
                 <ContentTemplate>
-                    <asp:Button ID="btSave" runat="server" CssClass="NewButton btnstyle  " Width="100px" Height="30px" TabIndex="8" Text="Save[Alt+S]" ToolTip="Save" />
+                    <asp:Button ID="btSave" runat="server" AccessKey="S" CssClass="NewButton btnstyle  " Width="100px" Height="30px" TabIndex="8" Text="Save[Alt+S]" ToolTip="Save" />
 
                     <asp:Button ID="btnClear" runat="server" CssClass="NewButton  btnstyle" Width="100px" Height="30px" Text="Clear[Alt+C]" TabIndex="10" AccessKey="C" ToolTip="Clear" />
 
