@@ -11,4 +11,5 @@ INSERT INTO patient_insurance (pt_no, in_code, tp_code, po_code, ins_policyno, i
     ('P001', 'IC1', 'TP1', 'PO1', 'CARD-OLD', '2027-03-31'), ('P001', 'IC2', 'TP2', 'PO2', 'CARD-NEW', '2028-06-30');
 INSERT INTO bed VALUES ('B01', 'OP-CHAIR-1'), ('B02', 'WARD-12');
 INSERT INTO admission VALUES ('P001', 'B02', NULL);
-INSERT INTO assessment VALUES ('A100', 'P002', 2500.5, 'PO1', 'ASS-CARD-9', 'IC1');
+INSERT INTO assessment VALUES ('A100', 'P002', 2500.5, 'PO1', 'ASS-CARD-9', 'IC1'),
+    ('A101', 'P002', 100, NULL, 'ASS-CARD-8', 'IC1'), ('A102', 'P002', 100, 'PO1', NULL, 'IC1');
