@@ -26,7 +26,7 @@ fi
 if [ -z "$(psql_admin -c "SELECT 1 FROM pg_database WHERE datname = 'insprereq'")" ]; then
     psql_admin -c "CREATE DATABASE insprereq OWNER insprereq"
 fi
-PGPASSWORD=insprereq psql -h 127.0.0.1 -U insprereq -d insprereq -v ON_ERROR_STOP=1 -q -f db/schema.sql
+PGOPTIONS="-c client_min_messages=warning" PGPASSWORD=insprereq psql -h 127.0.0.1 -U insprereq -d insprereq -v ON_ERROR_STOP=1 -q -f db/schema.sql
 
 dotnet build src/App.vbproj -nologo -v q
 
