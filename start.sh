@@ -41,7 +41,7 @@ nginx -p "$root/" -c nginx.conf
 
 url=http://127.0.0.1:8080/Insurance/AddInsPreRequest.aspx
 for i in $(seq 120); do
-    curl -s -o /dev/null "$url" && [ "$(curl -s -o /dev/null -w '%{http_code}' "$url")" != 502 ] && break
+    case $(curl -s -o /dev/null -w '%{http_code}' "$url") in 000|502) ;; *) break ;; esac
     sleep 1
 done
 echo "The page: $url"

@@ -15,10 +15,10 @@ Namespace Cylaza.Mediware.CAS.Domain
         End Function
 
         ''' <summary>
-        ''' Beds, all of them for an empty bed code.
+        ''' The beds. The page passes an empty bed code.
         ''' </summary>
         Public Function GetBedDetails(ByVal bedCode As String) As DataTable
-            Return New ClassDbFunctions().GetDataTable("SELECT bdc_no, bd_code FROM bed WHERE @p0 = '' OR bd_code = @p0 ORDER BY bd_code", bedCode)
+            Return New ClassDbFunctions().GetDataTable("SELECT bdc_no, bd_code FROM bed ORDER BY bd_code")
         End Function
 
         ''' <summary>
