@@ -125,7 +125,7 @@ Partial Public Class AddInsPreRequest
             End If
 
 
-            If txtAmount.Value = 0 Then
+            If Not IsNumeric(txtAmount.Value) OrElse txtAmount.Value = 0 Then
                 RunScript("ShowError('Warning','Please enter amount.'); $('#txtAmount').select();")
                 Exit Sub
             End If
@@ -290,7 +290,7 @@ Partial Public Class AddInsPreRequest
                         divLbl_GenderAge.InnerText = genderAge
                         Session("genderAge") = genderAge
 
-                        divLbl_PatientName.InnerHtml = Convert.ToString(dt.Rows(0)("PTC_PTNAME"))
+                        divLbl_PatientName.InnerText = Convert.ToString(dt.Rows(0)("PTC_PTNAME"))
                         Session("PatName") = dt.Rows(0)("PTC_PTNAME")
 
                         Div_TPAName.Focus()
@@ -448,13 +448,13 @@ Partial Public Class AddInsPreRequest
                 LoadInPatientInfo(IIf(IsDBNull(dtIns.Rows(0)("PT_NO")) = True, "", dtIns.Rows(0)("PT_NO")))
 
 
-                txtAmount.Value = IIf(IsDBNull(dtIns.Rows(0)("PAN_ESTAMOUNT")) = True, FormatNumber(0, decimalCount), FormatNumber(dtIns.Rows(0)("PAN_ESTAMOUNT"), decimalCount))
+                txtAmount.Value = If(IsDBNull(dtIns.Rows(0)("PAN_ESTAMOUNT")) = True, FormatNumber(0, decimalCount), FormatNumber(dtIns.Rows(0)("PAN_ESTAMOUNT"), decimalCount))
 
                 txtPolicyName.Value = IIf(IsDBNull(dtIns.Rows(0)("POC_NAME")) = True, "", dtIns.Rows(0)("POC_NAME"))
                 hdnPolicyCode.Value = IIf(IsDBNull(dtIns.Rows(0)("PO_CODE")) = True, "", dtIns.Rows(0)("PO_CODE"))
                 txtPolicyNo.Value = IIf(IsDBNull(dtIns.Rows(0)("INS_POLICYNO")) = True, "", dtIns.Rows(0)("INS_POLICYNO"))
                 hdnPolicyType.Value = IIf(IsDBNull(dtIns.Rows(0)("POC_TYPE")) = True, "", dtIns.Rows(0)("POC_TYPE"))
-                If dtIns.Rows(0)("PT_NO") = "T" Then
+                If hdnPolicyType.Value = "T" Then
                     Div_TPAName.Value = IIf(IsDBNull(dtIns.Rows(0)("TPA_NAME")) = True, "", dtIns.Rows(0)("TPA_NAME"))
                     hidTPACode.Value = IIf(IsDBNull(dtIns.Rows(0)("PAC_ASSTPAINSCODE")) = True, "", dtIns.Rows(0)("PAC_ASSTPAINSCODE"))
                 Else

@@ -50,6 +50,7 @@ Public Class PageTests
         AssertPolicy(html, "VIDAL HEALTH", "UNITED INSURANCE", "GOLD PLAN", "CARD-NEW", "TP2 IC2 PO2 G")
         Assert.Equal({"WARD-12", "B02"}, {Site.Value(html, "txtBedNo"), Site.Value(html, "hiddenBedNo")})
         Assert.Equal("OP-CHAIR-1", Site.Value(SearchPatient("P001", "cmbType", "O"), "txtBedNo"))
+        Assert.Contains(">Anita Rao &lt;Ani&gt;<", SearchPatient("P002"))
     End Sub
 
     <Fact>
@@ -96,10 +97,13 @@ Public Class PageTests
     Public Sub SearchByAssessment_FillsPatientAmountPolicyAndInsurance()
         For Each button In {"btnSearch", "btnAssSearch"}
             Dim html = site.Post(AssessmentMode(), "txt_AssessId", "A100", button, "Search")
-            Assert.Equal("Anita Rao", Site.Text(html, "divLbl_PatientName"))
+            Assert.Equal("Anita Rao <Ani>", Site.Text(html, "divLbl_PatientName"))
             Assert.Equal("2,500.500", Site.Value(html, "txtAmount"))
             AssertPolicy(html, "", "STAR HEALTH", "FAMILY FLOATER", "ASS-CARD-9", " IC1 PO1 F")
         Next
+        Dim forTpaWithoutAmount = site.Post(AssessmentMode(), "txt_AssessId", "A103", "btnSearch", "Search")
+        Assert.Equal("0.000", Site.Value(forTpaWithoutAmount, "txtAmount"))
+        AssertPolicy(forTpaWithoutAmount, "MEDI ASSIST", "", "CASHLESS", "ASS-CARD-7", "TP1  PO3 T")
     End Sub
 
     <Fact>
