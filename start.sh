@@ -3,7 +3,6 @@
 set -euo pipefail
 cd "$(dirname "$0")"
 root=$PWD
-export MONO_IOMAP=all
 
 if ! command -v fastcgi-mono-server4 >/dev/null || ! command -v nginx >/dev/null || ! command -v mcs >/dev/null || ! command -v pg_ctlcluster >/dev/null; then
     apt-get update -qq
