@@ -431,7 +431,7 @@ Partial Public Class AddInsPreRequest
         End Try
 
     End Sub
-    Private Sub LoadAssesmentdetails(patientNo As String)
+    Private Sub LoadAssesmentdetails(assessmentNo As String)
         Try
             Dim obj As New PatientBLL
 
