@@ -304,18 +304,18 @@ Partial Public Class AddInsPreRequest
                             If instable.Rows.Count > 0 Then
                                 Dim dataView As DataView = New DataView(instable)
                                 dataView.Sort = "INS_SLNO desc"
-                                Dim distinctValues As DataTable = dataView.ToTable()
+                                Dim sortedPolicies As DataTable = dataView.ToTable()
 
-                                txtInsurance.Value = distinctValues.Rows(0)("INSCOMPANY").ToString
-                                txtPolicyName.Value = distinctValues.Rows(0)("POLICYNAME").ToString
-                                txtPolicyNo.Value = distinctValues.Rows(0)("INS_POLICYNO").ToString
-                                Div_TPAName.Value = distinctValues.Rows(0)("TPANAME").ToString
+                                txtInsurance.Value = sortedPolicies.Rows(0)("INSCOMPANY").ToString
+                                txtPolicyName.Value = sortedPolicies.Rows(0)("POLICYNAME").ToString
+                                txtPolicyNo.Value = sortedPolicies.Rows(0)("INS_POLICYNO").ToString
+                                Div_TPAName.Value = sortedPolicies.Rows(0)("TPANAME").ToString
 
 
-                                hdnPolicyCode.Value = distinctValues.Rows(0)("PO_CODE").ToString
-                                hidInsCode.Value = distinctValues.Rows(0)("IN_CODE").ToString
-                                hidTPACode.Value = distinctValues.Rows(0)("TP_CODE").ToString
-                                hdnPolicyType.Value = distinctValues.Rows(0)("POC_TYPE").ToString
+                                hdnPolicyCode.Value = sortedPolicies.Rows(0)("PO_CODE").ToString
+                                hidInsCode.Value = sortedPolicies.Rows(0)("IN_CODE").ToString
+                                hidTPACode.Value = sortedPolicies.Rows(0)("TP_CODE").ToString
+                                hdnPolicyType.Value = sortedPolicies.Rows(0)("POC_TYPE").ToString
 
                                 RunScript("$('#txtAmount').select();", True)
                             End If
