@@ -47,11 +47,6 @@ Partial Public Class AddInsPreRequest
 
             hidDecimal.Value = IIf(decimalCount = 0, 2, decimalCount)
 
-            Dim insSlno As String
-            If Request.QueryString("ptno") <> "" Then
-                insSlno = Request.QueryString("ins_no")
-            End If
-
             If IsPostBack = False Then
                 txtAmount.Value = FormatNumber(0, decimalCount)
                 txt_patientId.Focus()
@@ -679,8 +674,6 @@ Partial Public Class AddInsPreRequest
                 Return True
             End If
         Catch ex As Exception
-            Dim GenFun1 As New GenFunction
-
             GenFun.AddToLogFile("Method : " & System.Reflection.MethodInfo.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
             Return False
         End Try
